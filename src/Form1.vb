@@ -111,6 +111,7 @@ Public Class Form1
 
         Catch exc As SqlException
 
+            confStatus.Close()
             MsgBox(exc.Message, MsgBoxStyle.OkOnly, "Erro SQL Exception")
 
         Catch exf As Exception
@@ -385,10 +386,9 @@ Public Class Form1
 
                 End With
 
-                Me.dgvDados.DataSource = myDs.Tables(0)
-
                 ' Columns.Add returns the new column's index. DataPropertyName must match a column
-                ' name of Contato exactly, or the cell stays empty.
+                ' name of Contato exactly, or the cell stays empty. The columns come before the
+                ' DataSource, as Mono leaves the cells empty of columns added after it.
                 colIdx = Me.dgvDados.Columns.Add("ContatoID", "Contato ID")
                 Me.dgvDados.Columns(colIdx).DataPropertyName = "ContatoID"
                 colIdx = Me.dgvDados.Columns.Add("Nome", "Nome")
@@ -397,6 +397,8 @@ Public Class Form1
                 Me.dgvDados.Columns(colIdx).DataPropertyName = "Sobrenome"
                 colIdx = Me.dgvDados.Columns.Add("Endereco", "Endereço")
                 Me.dgvDados.Columns(colIdx).DataPropertyName = "Endereco"
+
+                Me.dgvDados.DataSource = myDs.Tables(0)
 
             Catch exc As SqlException
 
