@@ -79,7 +79,6 @@ Class Sessao
 
                 Enviar()
             Loop
-        Catch ex As EndOfStreamException
         Catch ex As IOException
         Finally
             banco.Dispose()
