@@ -90,9 +90,10 @@ Public Class Form1
             confStatus.Show("Se conectando ao SQL Server...")
         End If
 
+        Dim myConn As New SqlConnection(connectionString)
+
         Try
 
-            Dim myConn As New SqlConnection(connectionString)
             Dim myCommand As New SqlCommand(SqlCreateDBQuery, myConn)
             myConn.Open()
             myCommand.ExecuteNonQuery()
@@ -118,6 +119,10 @@ Public Class Form1
 
             confStatus.Close()
             MsgBox(exf.Message, MsgBoxStyle.OkOnly, "A conexão falhou...")
+
+        Finally
+
+            myConn.Close()
 
         End Try
 
@@ -172,9 +177,10 @@ Public Class Form1
         "Nome NVarChar(40) NOT NULL,Sobrenome NVarChar(40) " + _
         "NOT NULL,Endereco NVarChar(100) NOT NULL)"
 
+        Dim myConn As New SqlConnection(connectionString)
+
         Try
 
-            Dim myConn As New SqlConnection(connectionString)
             Dim myCommand As New SqlCommand(SqlTabelaQueryString, myConn)
             myConn.Open()
             myCommand.ExecuteNonQuery()
@@ -191,6 +197,10 @@ Public Class Form1
 
             MessageBox.Show(exc.ToString, "Erro SQL Exception!", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        Finally
+
+            myConn.Close()
 
         End Try
 
@@ -221,6 +231,8 @@ Public Class Form1
 
             MessageBox.Show(exc.ToString, "Erro SQL Exception!", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+            myConn.Close()
+            Exit Sub
 
         End Try
 
@@ -249,6 +261,10 @@ Public Class Form1
             MessageBox.Show(exc.ToString, "Erro SQL Exception!", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+        Finally
+
+            myConn.Close()
+
         End Try
 
     End Sub
@@ -274,6 +290,8 @@ Public Class Form1
 
             MessageBox.Show(exc.ToString, "Erro SQL Exception!", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+            myConn.Close()
+            Exit Sub
 
         End Try
 
@@ -301,6 +319,10 @@ Public Class Form1
             MessageBox.Show(exc.ToString, "Erro SQL Exception!", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+        Finally
+
+            myConn.Close()
+
         End Try
 
     End Sub
@@ -313,9 +335,10 @@ Public Class Form1
         ' The three-part name lets this run without a USE. Contato has no key, so each run appends
         ' another full copy of the Employees rows.
         SqlRMQueryString = "EXECUTE TesteDB.dbo.AdicionaContatos"
+        Dim myConn As New SqlConnection(connectionString)
+
         Try
 
-            Dim myConn As New SqlConnection(connectionString)
             Dim myCommand As New SqlCommand(SqlRMQueryString, myConn)
             myConn.Open()
             myCommand.ExecuteNonQuery()
@@ -332,6 +355,10 @@ Public Class Form1
 
             MessageBox.Show(exc.ToString, "Erro SQL Exception!", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        Finally
+
+            myConn.Close()
 
         End Try
 

@@ -6,6 +6,8 @@
 <TestFixture(), Apartment(System.Threading.ApartmentState.STA)> _
 Public Class Form1Tests
 
+    Private Const SemServidor As String = "Server=localhost,1;DataBase=;Integrated Security=SSPI"
+
     Private Shared ReadOnly CampoConexao As FieldInfo = GetType(Form1).GetField("connectionString", BindingFlags.NonPublic Or BindingFlags.Instance)
 
     Private form As Form1
@@ -40,8 +42,11 @@ Public Class Form1Tests
                                      Next
                                  End Sub
         relogio.Start()
-        clique()
-        relogio.Dispose()
+        Try
+            clique()
+        Finally
+            relogio.Dispose()
+        End Try
         Return caixas
 
     End Function
@@ -130,6 +135,9 @@ Public Class Form1Tests
         Assert.AreEqual({True, True, True, True, False, False}, Habilitados())
         CollectionAssert.AreEquivalent({"Contato|u", "AdicionaContatos|p"}, Consultar("SELECT name, type FROM TesteDB.dbo.sysobjects"))
 
+        CampoConexao.SetValue(form, SemServidor)
+        StringAssert.StartsWith("Erro SQL Exception!: ", Clicar(AddressOf form.btnCriarSP.PerformClick).Single())
+
     End Sub
 
     <Test()> _
@@ -140,6 +148,9 @@ Public Class Form1Tests
         Assert.AreEqual({"Status da criação da SQL View: View 'GetContatos' criada com sucesso."}, Clicar(AddressOf form.btnCriarView.PerformClick))
         Assert.AreEqual({True, True, True, True, True, False}, Habilitados())
         CollectionAssert.AreEquivalent({"Contato|u", "AdicionaContatos|p", "GetContatos|v"}, Consultar("SELECT name, type FROM TesteDB.dbo.sysobjects"))
+
+        CampoConexao.SetValue(form, SemServidor)
+        StringAssert.StartsWith("Erro SQL Exception!: ", Clicar(AddressOf form.btnCriarView.PerformClick).Single())
 
     End Sub
 
@@ -197,7 +208,7 @@ Public Class Form1Tests
     <Test()> _
     Public Sub Passo1_SemServidor_MostraOErroEFicaNoPasso1()
 
-        CampoConexao.SetValue(form, "Server=localhost,1;DataBase=;Integrated Security=SSPI")
+        CampoConexao.SetValue(form, SemServidor)
 
         Dim caixas As List(Of String) = Clicar(AddressOf form.btnCriarDB.PerformClick)
 
