@@ -331,15 +331,15 @@ Public Class Form1
                                    ByVal e As System.EventArgs) _
                                    Handles btnPopularTabela.Click
 
-        Dim SqlRMQueryString As String
+        Dim SqlPopularQueryString As String
         ' The three-part name lets this run without a USE. Contato has no key, so each run appends
         ' another full copy of the Employees rows.
-        SqlRMQueryString = "EXECUTE TesteDB.dbo.AdicionaContatos"
+        SqlPopularQueryString = "EXECUTE TesteDB.dbo.AdicionaContatos"
         Dim myConn As New SqlConnection(connectionString)
 
         Try
 
-            Dim myCommand As New SqlCommand(SqlRMQueryString, myConn)
+            Dim myCommand As New SqlCommand(SqlPopularQueryString, myConn)
             myConn.Open()
             myCommand.ExecuteNonQuery()
             myConn.Close()
